@@ -150,7 +150,7 @@ Public Class ImageViewer
                 Call GetImage(imageFilename, imageFile)
             Catch ex As Exception
 
-                Call GetImage(modResources.image(imageFilename, My.Computer.FileSystem.GetFileInfo(imageFilename).Extension), imageFile)
+                Call GetImage(get_image(imageFilename, My.Computer.FileSystem.GetFileInfo(imageFilename).Extension), imageFile)
             End Try
 
             ' A failed load shows the placeholder picture and clears m_loaded. A successful load

@@ -100,6 +100,14 @@ Public Class frmComposite
         lassoStart = Point.Empty
     End Sub
 
+    Private Sub pic1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        ' While the left button is down the lasso spans from lassoStart to the pointer.
+        If e.Button = MouseButtons.Left Then
+            lassoRect = New Rectangle(Math.Min(lassoStart.X, e.X), Math.Min(lassoStart.Y, e.Y), Math.Abs(e.X - lassoStart.X), Math.Abs(e.Y - lassoStart.Y))
+            pic1.Invalidate()
+        End If
+    End Sub
+
     Private Sub pic1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pic1.Paint
         If lassoRect <> Rectangle.Empty Then
             e.Graphics.DrawRectangle(lassoPen, lassoRect)

@@ -560,6 +560,7 @@ Partial Public Class frmMain
 
         bUseProxy = GetRegValue(RegistryHive.CurrentUser, "Software\Integrated Imaging\INETUserAccess", "Proxy", 0)
         bUseProxyDef = GetRegValue(RegistryHive.CurrentUser, "Software\Integrated Imaging\INETUserAccess", "ProxyDef", 0)
+        bClearCache = GetRegValue(RegistryHive.CurrentUser, "Software\Integrated Imaging\INETUserAccess", "ClearCache", 0)
 
         Dim strZoom As String
         strZoom = GetRegValue(RegistryHive.CurrentUser, "Software\Integrated Imaging\INETUserAccess", "Zoom", "100")
@@ -791,7 +792,7 @@ Partial Public Class frmMain
 
                         If File.Exists(ViewOne.ImageLocation) Then
 
-                            imagesToPrint.Add(File.ReadAllBytes(ViewOne.ImageLocation))
+                            imagesToPrint.AddRange(image_pages(ViewOne.ImageLocation))
 
 
                         End If
@@ -990,7 +991,7 @@ Partial Public Class frmMain
         frmSettings.ShowDialog(Me)
 
         If Not frmSettings.needtochange Is Nothing AndAlso frmSettings.needtochange.Trim.Length > 0 Then
-
+            changeThumbSize()
         End If
 
         frmSettings.Close()
