@@ -1,0 +1,97 @@
+Imports System.Diagnostics
+Imports System.Drawing.Imaging
+
+''' <summary>
+''' Files the tests open: pictures, PDFs and IIF files, and the image-server stand-in serving them.
+''' </summary>
+Public Module Data
+
+    Public ReadOnly Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "solvadex-tests-" & Process.GetCurrentProcess().Id)).FullName
+    Public ReadOnly Served As String = Directory.CreateDirectory(Path.Combine(Folder, "served")).FullName
+    Public Const ServerUrl As String = "http://127.0.0.1:8087/"
+    Private server As Process
+
+    Public Function Picture(ByVal strName As String, ByVal nWidth As Integer, ByVal nHeight As Integer, Optional ByVal strFolder As String = Nothing) As String
+        Dim strFile As String = Path.Combine(If(strFolder, Folder), strName)
+        Using bmp As New Bitmap(nWidth, nHeight)
+            Using g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                g.FillRectangle(Brushes.Black, 0, 0, nWidth \ 2, nHeight \ 2)
+            End Using
+            bmp.Save(strFile, If(strName.EndsWith(".jpg"), ImageFormat.Jpeg, ImageFormat.Png))
+        End Using
+        Return strFile
+    End Function
+
+    ''' <summary>
+    ''' A TIFF with two pages.
+    ''' </summary>
+    Public Function TwoPageTiff() As String
+        Dim strFile As String = Path.Combine(Folder, "two.tif")
+        Dim tiffCodec As ImageCodecInfo = ImageCodecInfo.GetImageEncoders().First(Function(c) c.MimeType = "image/tiff")
+        Using first As New Bitmap(200, 100), second As New Bitmap(100, 200)
+            Using p As New EncoderParameters(1)
+                p.Param(0) = New EncoderParameter(Encoder.SaveFlag, CLng(EncoderValue.MultiFrame))
+                first.Save(strFile, tiffCodec, p)
+                p.Param(0) = New EncoderParameter(Encoder.SaveFlag, CLng(EncoderValue.FrameDimensionPage))
+                first.SaveAdd(second, p)
+                p.Param(0) = New EncoderParameter(Encoder.SaveFlag, CLng(EncoderValue.Flush))
+                first.SaveAdd(p)
+            End Using
+        End Using
+        Return strFile
+    End Function
+
+    ''' <summary>
+    ''' A PDF with the given number of pages.
+    ''' </summary>
+    Public Function Pdf(ByVal strName As String, ByVal nPages As Integer, Optional ByVal strFolder As String = Nothing) As String
+        Dim strFile As String = Path.Combine(If(strFolder, Folder), strName)
+        Using doc As New PdfSharp.Pdf.PdfDocument
+            For i As Integer = 1 To nPages
+                Using gfx = PdfSharp.Drawing.XGraphics.FromPdfPage(doc.AddPage())
+                    gfx.DrawRectangle(PdfSharp.Drawing.XBrushes.Black, 50, 50, 100 * i, 100)
+                End Using
+            Next
+            doc.Save(strFile)
+        End Using
+        Return strFile
+    End Function
+
+    Public Function PdfPages(ByVal strFile As String) As Integer
+        Using doc = PdfSharp.Pdf.IO.PdfReader.Open(strFile, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
+            Return doc.PageCount
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' An IIF file with the header that the uploads need and one DOC line per document.
+    ''' </summary>
+    Public Function Iif(ByVal strName As String, ByVal bRights As Boolean, ByVal ParamArray docLines() As String) As String
+        Dim strFile As String = Path.Combine(Folder, strName)
+        File.WriteAllLines(strFile, {"ACCESS=KEY1", "USER=jdoe", "SESSION=S1", "INDEXID=42", "DATAURL=" & ServerUrl & "data",
+                                     "APPROVE=" & If(bRights, "1", "0"), "UPLOAD=" & If(bRights, "1", "0")}.Concat(docLines.Select(Function(l) "DOC=" & l)))
+        Return strFile
+    End Function
+
+    ''' <summary>
+    ''' Starts the image-server stand-in on the address of the program's setting, once.
+    ''' </summary>
+    Public Sub StartServer()
+        If server IsNot Nothing Then Return
+        server = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ImageServer.exe") & """ """ & Served & """ 8087") With {.UseShellExecute = False})
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() server.Kill()
+        UI.WaitFor(Function()
+                       Try
+                           Using client As New Net.WebClient
+                               client.DownloadString(ServerUrl & "none")
+                           End Using
+                       Catch ex As Net.WebException When ex.Response IsNot Nothing
+                           Return True
+                       Catch ex As Exception
+                       End Try
+                       Return False
+                   End Function, 20)
+    End Sub
+
+End Module

@@ -1,0 +1,49 @@
+Imports System.Diagnostics
+Imports Microsoft.Win32
+
+Public Class StartTests
+
+    Private Const RegKey As String = "Software\Integrated Imaging\INETUserAccess"
+
+    <Fact>
+    Public Sub ProgramStartsWithItsArgumentOpen()
+        Dim strFile As String = Iif("start.iif", False, Picture("start.png", 60, 40) & "|Start Page|0|1|0|||")
+        Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SOLVADEX.exe")
+        Using program As Process = Process.Start(New ProcessStartInfo("mono", """" & exe & """ """ & strFile & """") With {.UseShellExecute = False})
+            Try
+                ' open_file names the main window after the file it opened.
+                Assert.True(UI.WaitFor(Function() xdotool("search --name start.iif").Length > 0, 30))
+            Finally
+                program.Kill()
+            End Try
+        End Using
+    End Sub
+
+    Private Function xdotool(ByVal strArgs As String) As String
+        Using p As Process = Process.Start(New ProcessStartInfo("xdotool", strArgs) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim strOut As String = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return strOut.Trim()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub WindowLayoutComesBackAtTheNextStart()
+        RunUI(Sub()
+                  Dim f As frmMain = MainForm()
+                  f.WindowState = FormWindowState.Normal
+                  f.SetBounds(40, 50, 700, 500)
+                  ' What closing does before the window goes (it ends the program, so it is called directly).
+                  Docs = {}
+                  GetType(frmMain).GetMethod("frmMain_FormClosing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                      .Invoke(f, {f, New FormClosingEventArgs(CloseReason.UserClosing, False)})
+                  Assert.Equal("Normal", GetRegValue(RegistryHive.CurrentUser, RegKey, "WindowState", ""))
+
+                  Dim nextStart As New frmMain
+                  nextStart.Show()
+                  Assert.Equal(New Rectangle(40, 50, 700, 500), nextStart.Bounds)
+                  nextStart.Hide()
+              End Sub)
+    End Sub
+
+End Class

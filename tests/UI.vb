@@ -1,0 +1,142 @@
+Imports System.Collections.Concurrent
+Imports System.Runtime.ExceptionServices
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs all window work of the tests on one thread, pumps its messages and answers its dialogs.
+''' </summary>
+Public Module UI
+
+    Private ReadOnly work As New BlockingCollection(Of Action)
+    Private uiThread As Thread
+    Private ReadOnly replies As New Queue(Of String)
+    Private answerTimer As Windows.Forms.Timer
+    Private seenDialog As Form
+    Public ReadOnly Answered As New List(Of String)
+
+    Public Sub RunUI(ByVal action As Action)
+        If uiThread Is Nothing Then
+            uiThread = New Thread(Sub()
+                                      For Each a As Action In work.GetConsumingEnumerable()
+                                          a()
+                                      Next
+                                  End Sub)
+            uiThread.SetApartmentState(ApartmentState.STA)
+            uiThread.IsBackground = True
+            uiThread.Start()
+        End If
+        Dim failure As Exception = Nothing
+        Using done As New ManualResetEventSlim
+            work.Add(Sub()
+                         Try
+                             replies.Clear()
+                             Answered.Clear()
+                             action()
+                         Catch ex As Exception
+                             failure = ex
+                         Finally
+                             done.Set()
+                         End Try
+                     End Sub)
+            done.Wait()
+        End Using
+        If failure IsNot Nothing Then ExceptionDispatchInfo.Capture(failure).Throw()
+    End Sub
+
+    Public Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Double = 20) As Boolean
+        Dim until As Date = Now.AddSeconds(seconds)
+        Do Until condition()
+            If Now > until Then Return False
+            Application.DoEvents()
+            Thread.Sleep(20)
+        Loop
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Answers the dialogs that open next, in order, with the text of the button to press;
+    ''' "=text" types the text into the dialog first and presses OK; "close" closes it. The title
+    ''' and text of each answered dialog are kept in Answered.
+    ''' </summary>
+    Public Sub Answer(ByVal ParamArray texts() As String)
+        For Each t As String In texts
+            replies.Enqueue(t)
+        Next
+        If answerTimer Is Nothing Then
+            answerTimer = New Windows.Forms.Timer With {.Interval = 250}
+            AddHandler answerTimer.Tick, AddressOf answer_dialog
+            answerTimer.Start()
+        End If
+    End Sub
+
+    Private Sub answer_dialog(ByVal sender As Object, ByVal e As EventArgs)
+        Dim dialog As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
+        If dialog Is Nothing OrElse replies.Count = 0 Then Return
+        If dialog IsNot seenDialog Then
+            seenDialog = dialog
+            Return
+        End If
+        seenDialog = Nothing
+        Dim reply As String = replies.Dequeue()
+        Answered.Add(dialog.Text & ": " & String.Join(" ", all_controls(dialog).OfType(Of Label).Select(Function(l) l.Text)) & String.Join(" ", all_controls(dialog).Where(Function(c) c.GetType().Name.Contains("MessageBox")).Select(Function(c) c.Text)))
+        If reply = "close" Then
+            dialog.Close()
+            Return
+        End If
+        If reply.StartsWith("=") Then
+            all_controls(dialog).OfType(Of TextBox).First().Text = reply.Substring(1)
+            reply = "OK"
+        End If
+        all_controls(dialog).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = reply).PerformClick()
+    End Sub
+
+    Private Function all_controls(ByVal parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(all_controls(c)))
+    End Function
+
+    ''' <summary>
+    ''' The main form, shown, as the program's default instance.
+    ''' </summary>
+    Public Function MainForm() As frmMain
+        Dim f As frmMain = SOLVADEX.My.MyProject.Forms.frmMain
+        If Not f.Visible Then
+            f.Show()
+            WaitFor(Function() f.IsHandleCreated, 5)
+        End If
+        Return f
+    End Function
+
+    ''' <summary>
+    ''' Opens the file as the toolbar does, and waits until its documents and downloads are in.
+    ''' </summary>
+    Public Function OpenFile(ByVal strFile As String) As frmMain
+        Dim f As frmMain = MainForm()
+        strCurrent_File = strFile
+        open_file(strFile, Path.GetFileName(strFile), f)
+        Assert.True(WaitFor(Function() f.ThumbnailPanel1.Controls.Count = Docs.Length AndAlso f.picMain.Image IsNot Nothing _
+                            AndAlso (down_thread Is Nothing OrElse Not down_thread.IsAlive)), "the file did not open")
+        Application.DoEvents()
+        Return f
+    End Function
+
+    Public Function Thumb(ByVal f As frmMain, ByVal nIndex As Integer) As ImageViewer
+        Return CType(f.ThumbnailPanel1.Controls(nIndex), ImageViewer)
+    End Function
+
+End Module
+
+Public Module Handlers
+    ''' <summary>
+    ''' Calls an event handler of the form as its control would (for events a test can't raise).
+    ''' </summary>
+    Public Sub Raise(ByVal target As Object, ByVal strHandler As String, ByVal sender As Object, ByVal e As EventArgs)
+        target.GetType().GetMethod(strHandler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(target, {sender, e})
+    End Sub
+
+    Public Sub ClickThumb(ByVal f As frmMain, ByVal nIndex As Integer)
+        Raise(f, "imageViewer_MouseClick", Thumb(f, nIndex), New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+        Application.DoEvents()
+    End Sub
+End Module
