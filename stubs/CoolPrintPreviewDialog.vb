@@ -1,7 +1,47 @@
+Imports System.Drawing.Printing
+
 ''' <summary>
-''' Stand-in for the outside print-preview dialog that no registry serves: Windows Forms' own
-''' preview, with the members the viewer calls (New, Document, ShowDialog(owner)).
+''' Stand-in for the outside print-preview dialog that no registry serves, with the members the
+''' viewer calls (New, Document, ShowDialog(owner)): Windows Forms' own preview control with a
+''' Print button that sends the document to the printer, and a Close button.
 ''' </summary>
 Public Class CoolPrintPreviewDialog
-    Inherits PrintPreviewDialog
+    Inherits Form
+
+    Private ReadOnly preview As New PrintPreviewControl With {.Dock = DockStyle.Fill}
+    Private WithEvents btnPrint As New Button With {.Text = "Print", .Dock = DockStyle.Left}
+    Private WithEvents btnClose As New Button With {.Text = "Close", .Dock = DockStyle.Left}
+
+    Public Sub New()
+        Dim bar As New Panel With {.Dock = DockStyle.Top, .Height = 28}
+        bar.Controls.Add(btnClose)
+        bar.Controls.Add(btnPrint)
+        Controls.Add(preview)
+        Controls.Add(bar)
+        Text = "Print Preview"
+        Size = New Size(800, 600)
+        StartPosition = FormStartPosition.CenterParent
+    End Sub
+
+    Public Property Document() As PrintDocument
+        Get
+            Return preview.Document
+        End Get
+        Set(ByVal value As PrintDocument)
+            preview.Document = value
+        End Set
+    End Property
+
+    Private Sub btnPrint_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnPrint.Click
+        Dim previewController As PrintController = preview.Document.PrintController
+        preview.Document.PrintController = New StandardPrintController()
+        preview.Document.Print()
+        preview.Document.PrintController = previewController
+        Close()
+    End Sub
+
+    Private Sub btnClose_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnClose.Click
+        Close()
+    End Sub
+
 End Class

@@ -28,16 +28,21 @@ Public Module Data
     ''' </summary>
     Public Function TwoPageTiff() As String
         Dim strFile As String = Path.Combine(Folder, "two.tif")
-        Dim tiffCodec As ImageCodecInfo = ImageCodecInfo.GetImageEncoders().First(Function(c) c.MimeType = "image/tiff")
-        Using first As New Bitmap(200, 100), second As New Bitmap(100, 200)
-            Using p As New EncoderParameters(1)
-                p.Param(0) = New EncoderParameter(Encoder.SaveFlag, CLng(EncoderValue.MultiFrame))
-                first.Save(strFile, tiffCodec, p)
-                p.Param(0) = New EncoderParameter(Encoder.SaveFlag, CLng(EncoderValue.FrameDimensionPage))
-                first.SaveAdd(second, p)
-                p.Param(0) = New EncoderParameter(Encoder.SaveFlag, CLng(EncoderValue.Flush))
-                first.SaveAdd(p)
-            End Using
+        Using tif As BitMiracle.LibTiff.Classic.Tiff = BitMiracle.LibTiff.Classic.Tiff.Open(strFile, "w")
+            For Each pageSize As Size In {New Size(200, 100), New Size(100, 200)}
+                tif.SetField(BitMiracle.LibTiff.Classic.TiffTag.IMAGEWIDTH, pageSize.Width)
+                tif.SetField(BitMiracle.LibTiff.Classic.TiffTag.IMAGELENGTH, pageSize.Height)
+                tif.SetField(BitMiracle.LibTiff.Classic.TiffTag.BITSPERSAMPLE, 8)
+                tif.SetField(BitMiracle.LibTiff.Classic.TiffTag.SAMPLESPERPIXEL, 1)
+                tif.SetField(BitMiracle.LibTiff.Classic.TiffTag.PHOTOMETRIC, BitMiracle.LibTiff.Classic.Photometric.MINISBLACK)
+                tif.SetField(BitMiracle.LibTiff.Classic.TiffTag.ROWSPERSTRIP, pageSize.Height)
+                tif.SetField(BitMiracle.LibTiff.Classic.TiffTag.PLANARCONFIG, BitMiracle.LibTiff.Classic.PlanarConfig.CONTIG)
+                tif.SetField(BitMiracle.LibTiff.Classic.TiffTag.SUBFILETYPE, BitMiracle.LibTiff.Classic.FileType.PAGE)
+                For y As Integer = 0 To pageSize.Height - 1
+                    tif.WriteScanline(Enumerable.Repeat(CByte(If(y < 20, 0, 255)), pageSize.Width).ToArray(), y)
+                Next
+                tif.WriteDirectory()
+            Next
         End Using
         Return strFile
     End Function
