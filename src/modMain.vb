@@ -56,7 +56,7 @@ Public Module modMain
     Private frmWaitWindow As Form = Nothing
 
     Public Function App_Path() As String
-        Return AppDomain.CurrentDomain.BaseDirectory
+        Return Path.GetDirectoryName(GetType(Documents).Assembly.Location) & Path.DirectorySeparatorChar
     End Function
 
     Public Function GetRegValue(ByVal hive As RegistryHive, ByVal strKey As String, ByVal strName As String, ByVal oDefault As Object) As String

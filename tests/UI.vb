@@ -86,8 +86,11 @@ Public Module UI
             Return
         End If
         If reply.StartsWith("=") Then
-            all_controls(dialog).OfType(Of TextBox).First().Text = reply.Substring(1)
-            reply = "OK"
+            ' Typed into the dialog's text field (a file dialog's is a combo box), then confirmed.
+            Dim field As Control = all_controls(dialog).OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+            If field Is Nothing Then field = all_controls(dialog).OfType(Of TextBox).First()
+            field.Text = reply.Substring(1)
+            reply = If(all_controls(dialog).OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "Save"), "Save", "OK")
         End If
         all_controls(dialog).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = reply).PerformClick()
     End Sub
