@@ -79,14 +79,20 @@ Public Module Data
         Return strFile
     End Function
 
+    Public Sub StopServer()
+        server.Kill()
+        server.WaitForExit()
+        server = Nothing
+    End Sub
+
     ''' <summary>
     ''' Starts the image-server stand-in on the address of the program's setting, once.
     ''' </summary>
     Public Sub StartServer()
         If server IsNot Nothing Then Return
         server = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ImageServer.exe") & """ """ & Served & """ 8087") With {.UseShellExecute = False})
-        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() server.Kill()
-        UI.WaitFor(Function()
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() If server IsNot Nothing Then server.Kill()
+        Assert.True(UI.WaitFor(Function()
                        Try
                            Using client As New Net.WebClient
                                client.DownloadString(ServerUrl & "none")
@@ -96,7 +102,7 @@ Public Module Data
                        Catch ex As Exception
                        End Try
                        Return False
-                   End Function, 20)
+                   End Function, 20) AndAlso Not server.HasExited, "the image server did not start (is port 8087 taken?)")
     End Sub
 
 End Module

@@ -80,7 +80,8 @@ Public Module UI
         End If
         seenDialog = Nothing
         Dim reply As String = replies.Dequeue()
-        Answered.Add(dialog.Text & ": " & String.Join(" ", all_controls(dialog).OfType(Of Label).Select(Function(l) l.Text)) & String.Join(" ", all_controls(dialog).Where(Function(c) c.GetType().Name.Contains("MessageBox")).Select(Function(c) c.Text)))
+        Dim messageText As Reflection.FieldInfo = dialog.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Answered.Add(dialog.Text & ": " & If(messageText Is Nothing, "", messageText.GetValue(dialog)))
         If reply = "close" Then
             dialog.Close()
             Return
@@ -116,10 +117,12 @@ Public Module UI
     ''' </summary>
     Public Function OpenFile(ByVal strFile As String) As frmMain
         Dim f As frmMain = MainForm()
+        ' A file that is still being opened (after an upload or a discard) is let finish first.
+        WaitFor(Function() Not f.Progress.Visible)
         strCurrent_File = strFile
         open_file(strFile, Path.GetFileName(strFile), f)
         Assert.True(WaitFor(Function() f.ThumbnailPanel1.Controls.Count = Docs.Length AndAlso f.picMain.Image IsNot Nothing _
-                            AndAlso (down_thread Is Nothing OrElse Not down_thread.IsAlive)), "the file did not open")
+                            AndAlso Not f.Progress.Visible), "the file did not open")
         Application.DoEvents()
         Return f
     End Function
