@@ -62,7 +62,9 @@ Public Module modMain
     Public Function GetRegValue(ByVal hive As RegistryHive, ByVal strKey As String, ByVal strName As String, ByVal oDefault As Object) As String
         Using regKey As RegistryKey = RegistryKey.OpenBaseKey(hive, RegistryView.Default).OpenSubKey(strKey)
             If regKey Is Nothing Then Return CStr(oDefault)
-            Return regKey.GetValue(strName, oDefault).ToString()
+            ' Value names are matched without regard to case, as the Windows registry does.
+            Dim strFound As String = regKey.GetValueNames().FirstOrDefault(Function(n) String.Compare(n, strName, True) = 0)
+            Return regKey.GetValue(If(strFound, strName), oDefault).ToString()
         End Using
     End Function
 

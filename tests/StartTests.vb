@@ -39,10 +39,24 @@ Public Class StartTests
                       .Invoke(f, {f, New FormClosingEventArgs(CloseReason.UserClosing, False)})
                   Assert.Equal("Normal", GetRegValue(RegistryHive.CurrentUser, RegKey, "WindowState", ""))
 
-                  Dim nextStart As New frmMain
-                  nextStart.Show()
-                  Assert.Equal(New Rectangle(40, 50, 700, 500), nextStart.Bounds)
-                  nextStart.Hide()
+                  f.SetBounds(0, 0, 300, 300)
+                  Restart(f)
+                  Assert.Equal(New Rectangle(40, 50, 700, 500), f.Bounds)
+
+                  ' The partial document and data windows keep theirs too.
+                  For Each makeWindow As Func(Of Form) In New Func(Of Form)() {Function() New frmComposite With {.setImage = New Bitmap(10, 10)}, Function() New Web With {.type = "DATA"}}
+                      Using window As Form = makeWindow()
+                          window.Show()
+                          window.WindowState = FormWindowState.Normal
+                          window.SetBounds(60, 70, 500, 400)
+                          window.Close()
+                      End Using
+                      Using window As Form = makeWindow()
+                          window.Show()
+                          Assert.Equal(New Rectangle(60, 70, 500, 400), window.Bounds)
+                          window.Close()
+                      End Using
+                  Next
               End Sub)
     End Sub
 

@@ -107,8 +107,10 @@ Public Module UI
         Dim f As frmMain = SOLVADEX.My.MyProject.Forms.frmMain
         If Not f.Visible Then
             f.Show()
-            WaitFor(Function() f.IsHandleCreated, 5)
         End If
+        ' Under the test host Command() is the host's own command line, which the form opens as
+        ' its file on load; that is let finish first.
+        WaitFor(Function() Not f.Progress.Visible)
         Return f
     End Function
 
@@ -116,9 +118,8 @@ Public Module UI
     ''' Opens the file as the toolbar does, and waits until its documents and downloads are in.
     ''' </summary>
     Public Function OpenFile(ByVal strFile As String) As frmMain
-        Dim f As frmMain = MainForm()
         ' A file that is still being opened (after an upload or a discard) is let finish first.
-        WaitFor(Function() Not f.Progress.Visible)
+        Dim f As frmMain = MainForm()
         strCurrent_File = strFile
         open_file(strFile, Path.GetFileName(strFile), f)
         Assert.True(WaitFor(Function() f.ThumbnailPanel1.Controls.Count = Docs.Length AndAlso f.picMain.Image IsNot Nothing _
@@ -126,6 +127,14 @@ Public Module UI
         Application.DoEvents()
         Return f
     End Function
+
+    ''' <summary>
+    ''' Starts the main form again as the program does (its Load), waiting for what it opens.
+    ''' </summary>
+    Public Sub Restart(ByVal f As frmMain)
+        Raise(f, "frmMain_Load", f, EventArgs.Empty)
+        MainForm()
+    End Sub
 
     Public Function Thumb(ByVal f As frmMain, ByVal nIndex As Integer) As ImageViewer
         Return CType(f.ThumbnailPanel1.Controls(nIndex), ImageViewer)
