@@ -23,15 +23,8 @@ Public Class Background
     Public Sub Run()
         RaiseEvent OnStart(0, m_Docs.GetUpperBound(0))
         For i As Integer = 0 To m_Docs.GetUpperBound(0)
-            Dim xDoc As Documents = m_Docs(i)
-            If xDoc.strFullPath.ToLower().StartsWith("http") AndAlso Not isWebOnly(xDoc) AndAlso Not isDataType(xDoc, "dataonly") _
-                AndAlso Not File.Exists(strCache & "\" & xDoc.strFileName) Then
-                Dim DownLoadThis As New Download
-                DownLoadThis.location = strCache & "\" & xDoc.strFileName
-                DownLoadThis.uri = xDoc.strFullPath
-                If DownLoadThis.DoDownload(False) Then
-                    RaiseEvent OnDownload(Me, New BackgroundEventArgs(False, "IMAGE" & i))
-                End If
+            If fetch_document(m_Docs(i), False) Then
+                RaiseEvent OnDownload(Me, New BackgroundEventArgs(False, "IMAGE" & i))
             End If
             RaiseEvent OnProgress(i)
         Next

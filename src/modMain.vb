@@ -213,14 +213,9 @@ Public Module modMain
             src = App_Path() & "web.jpg"
         ElseIf xDoc.strFullPath.ToLower().StartsWith("http") Then
             src = strCache & "\" & xDoc.strFileName
-            If Not File.Exists(src) Then
-                If Not bNoWait Then wait(xForm, "", "")
-                Dim DownLoadThis As New Download
-                DownLoadThis.location = src
-                DownLoadThis.uri = xDoc.strFullPath
-                If DownLoadThis.DoDownload(False) Then reloadTHumb(xViewer, nCurrentImgIndex)
-                nowait(xForm)
-            End If
+            If Not File.Exists(src) AndAlso Not bNoWait Then wait(xForm, "", "")
+            If fetch_document(xDoc, False) Then reloadTHumb(xViewer, nCurrentImgIndex)
+            nowait(xForm)
         Else
             src = xDoc.strFullPath
         End If
@@ -245,6 +240,18 @@ Public Module modMain
         End Select
         zoom_image()
     End Sub
+
+    ''' <summary>
+    ''' Downloads an http document that is not yet in the cache; True when it was downloaded now.
+    ''' </summary>
+    Public Function fetch_document(ByVal xDoc As Documents, ByVal bShowError As Boolean) As Boolean
+        If Not xDoc.strFullPath.ToLower().StartsWith("http") OrElse isWebOnly(xDoc) OrElse isDataType(xDoc, "dataonly") _
+            OrElse File.Exists(strCache & "\" & xDoc.strFileName) Then Return False
+        Dim DownLoadThis As New Download
+        DownLoadThis.location = strCache & "\" & xDoc.strFileName
+        DownLoadThis.uri = xDoc.strFullPath
+        Return DownLoadThis.DoDownload(bShowError)
+    End Function
 
     Public Sub reloadTHumb(ByVal xViewer As ImageViewer, ByVal nIndex As Integer)
         xViewer.LoadImage(strCache & "\" & Docs(nIndex).strFileName, 256, 256)

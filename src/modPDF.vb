@@ -73,12 +73,8 @@ Public Module modPDF
                         xDoc.bPrintOther = client.DownloadData(xDoc.sprintURL)
                     End Using
                 End If
-            ElseIf xDoc.strFullPath.ToLower().StartsWith("http") AndAlso Not isWebOnly(xDoc) AndAlso Not isDataType(xDoc, "dataonly") _
-                AndAlso Not File.Exists(strCache & "\" & xDoc.strFileName) Then
-                Dim DownLoadThis As New Download
-                DownLoadThis.location = strCache & "\" & xDoc.strFileName
-                DownLoadThis.uri = xDoc.strFullPath
-                If DownLoadThis.DoDownload(True) Then reloadTHumb(ViewOne, nIndex)
+            ElseIf fetch_document(xDoc, True) Then
+                reloadTHumb(ViewOne, nIndex)
             End If
         Next
     End Sub
