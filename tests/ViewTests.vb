@@ -8,7 +8,8 @@ Public Class ViewTests
         Dim strFile As String = Iif("click.iif", False,
             Picture("c1.png", 100, 50) & "|One|0|1|0|||",
             Picture("c2.png", 70, 90) & "|Two|0|2|0|||",
-            ServerUrl & "data1|Data|0|3|0|||dataonly")
+            ServerUrl & "data1|Data|0|3|0|||dataonly",
+            ServerUrl & "page.html|Web|1|4|0|||")
         RunUI(Sub()
                   Dim f As frmMain = OpenFile(strFile)
                   ClickThumb(f, 1)
@@ -22,6 +23,10 @@ Public Class ViewTests
                   Assert.Equal("DATA", xWebForm.type)
                   Assert.True(xWebForm.Visible)
                   xWebForm.Close()
+                  ' A web-only document shows its page in the browser beside its placeholder.
+                  ClickThumb(f, 3)
+                  Assert.True(f.WebMain.Visible)
+                  Assert.True(Docs(3).bLoaded)
               End Sub)
     End Sub
 
