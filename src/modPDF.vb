@@ -113,7 +113,7 @@ Public Module modPDF
                     End If
                 Next
                 If bEncrypt Then pdf.SecuritySettings.UserPassword = strPassword
-                pdf.Save(strOutFile.Replace("\"c, Path.DirectorySeparatorChar))
+                pdf.Save(strOutFile)
             End Using
             Return strOutFile
         Catch ex As Exception
