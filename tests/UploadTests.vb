@@ -39,6 +39,20 @@ Public Class UploadTests
     End Sub
 
     <Fact>
+    Public Sub ApprovingSelectedDocumentsFollowsTheirApprovalStrings()
+        Dim strFile As String = Changes(True)
+        RunUI(Sub()
+                  Dim f As frmMain = OpenFile(strFile)
+                  Thumb(f, 1).Selected = True
+                  Raise(f, "mnuFlow_Opening", f.mnuFlow, New CancelEventArgs())
+                  f.ApproveToolStripMenuItem1.PerformClick()
+                  Assert.Equal({True, True, False, False}, Docs.Select(Function(d) d.bApproved))
+                  Assert.True(f.UploadDocumentChangesToolStripMenuItem.Enabled)
+                  discard_changes()
+              End Sub)
+    End Sub
+
+    <Fact>
     Public Sub UploadSendsTheChangesAndOpensTheFileAgain()
         Dim strFile As String = Changes(True)
         Dim strLog As String = Path.Combine(Served, "approvals.log")
