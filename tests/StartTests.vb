@@ -9,15 +9,39 @@ Public Class StartTests
     Public Sub ProgramStartsWithItsArgumentOpen()
         Dim strFile As String = Iif("start.iif", False, Picture("start.png", 60, 40) & "|Start Page|0|1|0|||")
         Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SOLVADEX.exe")
+        ' The tests' own windows are hidden, so that only the program's window can be seen there.
+        RunUI(Sub()
+                  For Each window As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                      window.Hide()
+                  Next
+              End Sub)
         Using program As Process = Process.Start(New ProcessStartInfo("mono", """" & exe & """ """ & strFile & """") With {.UseShellExecute = False})
             Try
                 ' open_file names the main window after the file it opened.
                 Assert.True(UI.WaitFor(Function() xdotool("search --name start.iif").Length > 0, 30))
+                ' Its thumbnail, made current, is drawn with its blue frame (the picture is black and white).
+                Dim geometry As Dictionary(Of String, Integer) = xdotool("search --name start.iif getwindowgeometry --shell").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries) _
+                    .Where(Function(l) l.Contains("=")).ToDictionary(Function(l) l.Split("="c)(0), Function(l) CInt(l.Split("="c)(1)))
+                Assert.True(UI.WaitFor(Function() has_blue(New Rectangle(geometry("X"), geometry("Y"), geometry("WIDTH"), geometry("HEIGHT"))), 30))
             Finally
                 program.Kill()
             End Try
         End Using
     End Sub
+
+    Private Function has_blue(ByVal rect As Rectangle) As Boolean
+        Using screen As New Bitmap(rect.Width, rect.Height)
+            Using g As Graphics = Graphics.FromImage(screen)
+                g.CopyFromScreen(rect.Location, Point.Empty, rect.Size)
+            End Using
+            For x As Integer = 0 To rect.Width - 1
+                For y As Integer = 0 To rect.Height - 1
+                    If screen.GetPixel(x, y).ToArgb() = Color.Blue.ToArgb() Then Return True
+                Next
+            Next
+        End Using
+        Return False
+    End Function
 
     Private Function xdotool(ByVal strArgs As String) As String
         Using p As Process = Process.Start(New ProcessStartInfo("xdotool", strArgs) With {.UseShellExecute = False, .RedirectStandardOutput = True})
