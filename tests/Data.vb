@@ -6,10 +6,12 @@ Imports System.Drawing.Imaging
 ''' </summary>
 Public Module Data
 
-    Public ReadOnly Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "solvadex-tests-" & Process.GetCurrentProcess().Id)).FullName
+    Public ReadOnly Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "solvadex-tests-" & Diagnostics.Process.GetCurrentProcess().Id)).FullName
     Public ReadOnly Served As String = Directory.CreateDirectory(Path.Combine(Folder, "served")).FullName
     Public Const ServerUrl As String = "http://127.0.0.1:8087/"
-    Private server As Process
+    Private server As Diagnostics.Process
+    ' The desktop's program for the tests: an xdg-open first on PATH that only writes down the file.
+    Private ReadOnly OpenedLog As String = recording_xdg_open()
 
     Public Function Picture(ByVal strName As String, ByVal nWidth As Integer, ByVal nHeight As Integer, Optional ByVal strFolder As String = Nothing) As String
         Dim strFile As String = Path.Combine(If(strFolder, Folder), strName)
@@ -79,6 +81,25 @@ Public Module Data
         Return strFile
     End Function
 
+    Private Function recording_xdg_open() As String
+        Dim strBin As String = Directory.CreateDirectory(Path.Combine(Folder, "bin")).FullName
+        Dim strLog As String = Path.Combine(Folder, "opened.txt")
+        File.WriteAllText(Path.Combine(strBin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & strLog & """" & vbLf)
+        Diagnostics.Process.Start("chmod", "+x """ & Path.Combine(strBin, "xdg-open") & """").WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", strBin & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Return strLog
+    End Function
+
+    ''' <summary>
+    ''' The files handed to the desktop's program since the last call, once there are nFiles of them.
+    ''' </summary>
+    Public Function Opened(ByVal nFiles As Integer) As String()
+        UI.WaitFor(Function() File.Exists(OpenedLog) AndAlso File.ReadAllLines(OpenedLog).Length >= nFiles)
+        Dim files As String() = If(File.Exists(OpenedLog), File.ReadAllLines(OpenedLog), New String() {})
+        File.Delete(OpenedLog)
+        Return files
+    End Function
+
     Public Sub StopServer()
         server.Kill()
         server.WaitForExit()
@@ -90,7 +111,7 @@ Public Module Data
     ''' </summary>
     Public Sub StartServer()
         If server IsNot Nothing Then Return
-        server = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ImageServer.exe") & """ """ & Served & """ 8087") With {.UseShellExecute = False})
+        server = Diagnostics.Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ImageServer.exe") & """ """ & Served & """ 8087") With {.UseShellExecute = False})
         AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() If server IsNot Nothing Then server.Kill()
         Assert.True(UI.WaitFor(Function()
                        Try

@@ -26,14 +26,11 @@ Public Class PdfMailTests
     End Function
 
     ''' <summary>
-    ''' Runs a menu item that ends by opening its PDF in the desktop's program. Mono 6.8 refuses to
-    ''' open a document that way ("Access denied"), so that last step is left out of the check.
+    ''' Runs a menu item that ends by opening its PDF in the desktop's program, and checks that it did.
     ''' </summary>
     Private Sub ThenOpened(ByVal menu As ToolStripMenuItem)
-        Try
-            menu.PerformClick()
-        Catch ex As ComponentModel.Win32Exception
-        End Try
+        menu.PerformClick()
+        Assert.Equal({App_Path() & "create.pdf"}, Opened(1))
     End Sub
 
     Private Function Messages() As String()
@@ -115,10 +112,12 @@ Public Class PdfMailTests
                           Assert.Equal(120, tif.GetField(TiffTag.IMAGEWIDTH)(0).ToInt())
                       End Using
                       Dim strSaved As String = Path.Combine(Folder, "partial.pdf")
-                      ' The file dialog, then the message that the PDF could not be opened here (see ThenOpened).
+                      ' The file dialog; an error message after it would be answered too, and counted.
                       Answer("=" & strSaved, "OK")
                       frm.SaveDocumentAsPDFToolStripMenuItem.PerformClick()
                       Assert.Equal(1, PdfReader.Open(strSaved, PdfDocumentOpenMode.Import).PageCount)
+                      Assert.Equal({strSaved}, Opened(1))
+                      Assert.Single(Answered)
                       frm.Close()
                   End Using
               End Sub)

@@ -15,7 +15,7 @@ Public Class StartTests
                       window.Hide()
                   Next
               End Sub)
-        Using program As Process = Process.Start(New ProcessStartInfo("mono", """" & exe & """ """ & strFile & """") With {.UseShellExecute = False})
+        Using program As Diagnostics.Process = Diagnostics.Process.Start(New ProcessStartInfo("mono", """" & exe & """ """ & strFile & """") With {.UseShellExecute = False})
             Try
                 ' open_file names the main window after the file it opened.
                 Assert.True(UI.WaitFor(Function() xdotool("search --name start.iif").Length > 0, 30))
@@ -44,7 +44,7 @@ Public Class StartTests
     End Function
 
     Private Function xdotool(ByVal strArgs As String) As String
-        Using p As Process = Process.Start(New ProcessStartInfo("xdotool", strArgs) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Using p As Diagnostics.Process = Diagnostics.Process.Start(New ProcessStartInfo("xdotool", strArgs) With {.UseShellExecute = False, .RedirectStandardOutput = True})
             Dim strOut As String = p.StandardOutput.ReadToEnd()
             p.WaitForExit()
             Return strOut.Trim()

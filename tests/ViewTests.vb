@@ -31,6 +31,21 @@ Public Class ViewTests
     End Sub
 
     <Fact>
+    Public Sub DoubleClickOpensTheDocumentInTheDesktopsProgram()
+        StartServer()
+        Picture("opened.png", 30, 30, Served)
+        Dim strLocal As String = Picture("local.png", 30, 30)
+        Dim strFile As String = Iif("open.iif", False, strLocal & "|Local|0|1|0|||", ServerUrl & "opened.png|Served|0|2|0|||")
+        RunUI(Sub()
+                  Dim f As frmMain = OpenFile(strFile)
+                  Raise(f, "picMain_DoubleClick", f.picMain, EventArgs.Empty)
+                  ClickThumb(f, 1)
+                  Raise(f, "picMain_DoubleClick", f.picMain, EventArgs.Empty)
+                  Assert.Equal({strLocal, Path.Combine(strCache, "opened.png")}, Opened(2))
+              End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ZoomItemsScaleTheDocumentAndFitFollowsTheWindow()
         Dim strFile As String = Picture("zoom.png", 400, 200)
         RunUI(Sub()
