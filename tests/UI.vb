@@ -106,6 +106,8 @@ Public Module UI
     Public Function MainForm() As frmMain
         Dim f As frmMain = SOLVADEX.My.MyProject.Forms.frmMain
         If Not f.Visible Then
+            ' Its handle first, as the program's start makes it (see MyApplication.OnCreateMainForm).
+            Dim hMainForm As IntPtr = f.Handle
             f.Show()
         End If
         ' Under the test host Command() is the host's own command line, which the form opens as
