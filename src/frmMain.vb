@@ -186,7 +186,6 @@ Partial Public Class frmMain
                 Dim nsize As Integer = ImageSize
 
                 newThumb = New ImageViewer
-                newThumb.Dock = DockStyle.Bottom
 
                 newThumb.displayname = sDisplay
                 newThumb.STBID = sSTBID

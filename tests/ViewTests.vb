@@ -97,6 +97,18 @@ Public Class ViewTests
     End Sub
 
     <Fact>
+    Public Sub ThumbnailPaneScrollsToTheLastDocument()
+        Dim strPage As String = Picture("scroll.png", 20, 20)
+        Dim strFile As String = Iif("scroll.iif", False, Enumerable.Repeat(strPage & "|Page|0|1|0|||", 60).ToArray())
+        RunUI(Sub()
+                  Dim f As frmMain = OpenFile(strFile)
+                  Assert.True(Thumb(f, 59).Bottom > f.ThumbnailPanel1.ClientSize.Height)
+                  f.ThumbnailPanel1.AutoScrollPosition = New Point(0, Thumb(f, 59).Bottom)
+                  Assert.InRange(Thumb(f, 59).Bottom, 0, f.ThumbnailPanel1.ClientSize.Height)
+              End Sub)
+    End Sub
+
+    <Fact>
     Public Sub EscapeStopsTheLoadingThreads()
         Dim lines As String() = Enumerable.Range(1, 40).Select(Function(i) Picture("many" & i & ".png", 800, 800) & "|Page " & i & "|0|" & i & "|0|||").ToArray()
         Dim strFile As String = Iif("many.iif", False, lines)
