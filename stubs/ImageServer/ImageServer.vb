@@ -22,6 +22,10 @@ Module ImageServer
                 Else
                     serve_file(context)
                 End If
+            Catch ex As IO.IOException
+                ' The client went away mid-answer: its connection is dropped, and the next one served.
+                context.Response.Abort()
+                Continue Do
             Catch ex As Exception
                 context.Response.StatusCode = 500
             End Try
