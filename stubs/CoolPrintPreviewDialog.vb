@@ -11,6 +11,7 @@ Public Class CoolPrintPreviewDialog
     Private ReadOnly preview As New PrintPreviewControl With {.Dock = DockStyle.Fill}
     Private WithEvents btnPrint As New Button With {.Text = "Print", .Dock = DockStyle.Left}
     Private WithEvents btnClose As New Button With {.Text = "Close", .Dock = DockStyle.Left}
+    Private documentController As PrintController
 
     Public Sub New()
         Dim bar As New Panel With {.Dock = DockStyle.Top, .Height = 28}
@@ -28,9 +29,25 @@ Public Class CoolPrintPreviewDialog
             Return preview.Document
         End Get
         Set(ByVal value As PrintDocument)
+            ' Mono's preview control draws nothing while the document holds another preview's
+            ' controller: here it holds none, and its own comes back when the dialog closes.
+            documentController = value.PrintController
+            value.PrintController = Nothing
             preview.Document = value
         End Set
     End Property
+
+    Protected Overrides Sub OnShown(ByVal e As EventArgs)
+        ' Windows keeps a dialog centred on its parent inside the screen's working area; Mono does not.
+        Dim area As Rectangle = Screen.FromControl(Me).WorkingArea
+        Location = New Point(Math.Max(area.Left, Math.Min(Left, area.Right - Width)), Math.Max(area.Top, Math.Min(Top, area.Bottom - Height)))
+        MyBase.OnShown(e)
+    End Sub
+
+    Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
+        preview.Document.PrintController = documentController
+        MyBase.OnFormClosed(e)
+    End Sub
 
     Private Sub btnPrint_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnPrint.Click
         Dim previewController As PrintController = preview.Document.PrintController

@@ -3,15 +3,23 @@ Imports System.Drawing.Printing
 Public Class PrintTests
 
     ''' <summary>
-    ''' Opens the print preview through the handler and returns how many pages it was given.
+    ''' Opens the print preview through the handler and returns how many pages it was given; the
+    ''' preview must lie wholly on the screen and show a page (white among its grey) when answered.
     ''' </summary>
     Private Function PreviewPages(ByVal document As PrintDocument, ByVal print As Action, ByVal ParamArray replies() As String) As Integer
         Dim nPages As Integer = 0
-        Dim counter As PrintPageEventHandler = Sub(s, e) nPages += 1
+        Dim bShown As Boolean = False
+        Dim counter As PrintPageEventHandler = Sub(s, e)
+                                                   nPages += 1
+                                                   If nPages > 1 Then Return
+                                                   Dim preview As Control = Application.OpenForms.OfType(Of CoolPrintPreviewDialog).Single().Controls.OfType(Of PrintPreviewControl).Single()
+                                                   AddHandler preview.FindForm().FormClosing, Sub() bShown = Windows.Forms.Screen.PrimaryScreen.WorkingArea.Contains(preview.FindForm().Bounds) AndAlso ScreenHas(preview.RectangleToScreen(preview.ClientRectangle), Color.White)
+                                               End Sub
         AddHandler document.PrintPage, counter
         Answer(If(replies.Length = 0, {"close"}, replies))
         print()
         RemoveHandler document.PrintPage, counter
+        Assert.True(bShown, "the preview was off the screen or showed no page")
         Return nPages
     End Function
 
@@ -26,6 +34,8 @@ Public Class PrintTests
                   Dim nBefore As Integer = If(Directory.Exists(strOut), Directory.GetFiles(strOut).Length, 0)
                   Assert.Equal(2, PreviewPages(f.ImagetoPrint, AddressOf f.mnuImage_Print.PerformClick, "Print"))
                   Assert.True(WaitFor(Function() Directory.Exists(strOut) AndAlso Directory.GetFiles(strOut).Length > nBefore, 30))
+                  ' A second preview of the same document shows its page too.
+                  Assert.Equal(1, PreviewPages(f.ImagetoPrint, AddressOf f.mnuImage_Print.PerformClick))
               End Sub)
     End Sub
 

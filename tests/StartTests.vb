@@ -22,26 +22,12 @@ Public Class StartTests
                 ' Its thumbnail, made current, is drawn with its blue frame (the picture is black and white).
                 Dim geometry As Dictionary(Of String, Integer) = xdotool("search --name start.iif getwindowgeometry --shell").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries) _
                     .Where(Function(l) l.Contains("=")).ToDictionary(Function(l) l.Split("="c)(0), Function(l) CInt(l.Split("="c)(1)))
-                Assert.True(UI.WaitFor(Function() has_blue(New Rectangle(geometry("X"), geometry("Y"), geometry("WIDTH"), geometry("HEIGHT"))), 30))
+                Assert.True(UI.WaitFor(Function() ScreenHas(New Rectangle(geometry("X"), geometry("Y"), geometry("WIDTH"), geometry("HEIGHT")), Color.Blue), 30))
             Finally
                 program.Kill()
             End Try
         End Using
     End Sub
-
-    Private Function has_blue(ByVal rect As Rectangle) As Boolean
-        Using screen As New Bitmap(rect.Width, rect.Height)
-            Using g As Graphics = Graphics.FromImage(screen)
-                g.CopyFromScreen(rect.Location, Point.Empty, rect.Size)
-            End Using
-            For x As Integer = 0 To rect.Width - 1
-                For y As Integer = 0 To rect.Height - 1
-                    If screen.GetPixel(x, y).ToArgb() = Color.Blue.ToArgb() Then Return True
-                Next
-            Next
-        End Using
-        Return False
-    End Function
 
     Private Function xdotool(ByVal strArgs As String) As String
         Using p As Diagnostics.Process = Diagnostics.Process.Start(New ProcessStartInfo("xdotool", strArgs) With {.UseShellExecute = False, .RedirectStandardOutput = True})

@@ -96,6 +96,24 @@ Public Module UI
         all_controls(dialog).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = reply).PerformClick()
     End Sub
 
+    ''' <summary>
+    ''' Whether that part of the screen shows the colour.
+    ''' </summary>
+    Public Function ScreenHas(ByVal rect As Rectangle, ByVal colour As Color) As Boolean
+        rect.Intersect(Windows.Forms.Screen.PrimaryScreen.Bounds)
+        Using screen As New Bitmap(rect.Width, rect.Height)
+            Using g As Graphics = Graphics.FromImage(screen)
+                g.CopyFromScreen(rect.Location, Point.Empty, rect.Size)
+            End Using
+            For x As Integer = 0 To rect.Width - 1
+                For y As Integer = 0 To rect.Height - 1
+                    If screen.GetPixel(x, y).ToArgb() = colour.ToArgb() Then Return True
+                Next
+            Next
+        End Using
+        Return False
+    End Function
+
     Private Function all_controls(ByVal parent As Control) As IEnumerable(Of Control)
         Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(all_controls(c)))
     End Function
