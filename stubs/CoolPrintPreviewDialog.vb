@@ -50,10 +50,8 @@ Public Class CoolPrintPreviewDialog
     End Sub
 
     Private Sub btnPrint_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnPrint.Click
-        Dim previewController As PrintController = preview.Document.PrintController
         preview.Document.PrintController = New StandardPrintController()
         preview.Document.Print()
-        preview.Document.PrintController = previewController
         Close()
     End Sub
 
