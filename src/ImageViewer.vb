@@ -181,6 +181,7 @@ Public Class ImageViewer
             imageWidth = imageWidth * scale
             imageHeight = imageHeight * scale
 
+            If Not Me.m_Image Is Nothing Then Me.m_Image.Dispose()
             Me.m_Image = New Bitmap(imageWidth, imageHeight)
             Dim g As Graphics = Graphics.FromImage(Me.m_Image)
             g.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
@@ -226,6 +227,7 @@ Public Class ImageViewer
             imageWidth = imageWidth * scale
             imageHeight = imageHeight * scale
 
+            If Not Me.m_Image Is Nothing Then Me.m_Image.Dispose()
             Me.m_Image = New Bitmap(imageWidth, imageHeight)
             Dim g As Graphics = Graphics.FromImage(Me.m_Image)
 

@@ -73,7 +73,7 @@ Public Class ThumbnailController
 
                     If UCase(Mid(_xdocs(i).strFullPath, 1, 4)).ToUpper = "HTTP" Then
                         If Not My.Computer.FileSystem.FileExists(strCache & "\" & (_xdocs(i).strFileName)) Then
-                            File_Exists = True
+                            File_Exists = bUseThreading OrElse isDataType(_xdocs(i), "dataonly")
                             If Not File_Exists Then
 
                                 Dim DownLoadThis As New Download
@@ -82,7 +82,13 @@ Public Class ThumbnailController
                                 If DownLoadThis.DoDownload(False) Then
 
                                     src = strCache & "\" & _xdocs(i).strFileName
-                                    GetImage(src, thumbnail)
+                                    Try
+                                        GetImage(src, thumbnail)
+                                    Catch ex As Exception
+                                        ' A downloaded file that is not a picture gets the placeholder for its extension.
+                                        src = get_image(src, My.Computer.FileSystem.GetFileInfo(src).Extension)
+                                        GetImage(src, thumbnail)
+                                    End Try
                                     image_name_valid = False
                                 Else
                                     MsgBox("Unable to download document - please check the proxy settings and try again.", vbExclamation & vbOKOnly, "System Message")

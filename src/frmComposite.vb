@@ -307,6 +307,7 @@ Public Class frmComposite
                 tImages = Nothing
                 tImages = Nothing
                 CreatePDFFromList(frmMain.List1, tFile, False, 0, False, True)
+                My.Computer.FileSystem.DeleteFile(App_Path() & "temp.tif")
                 ' The output file's existence is the only success check.
                 If My.Computer.FileSystem.FileExists(tFile) Then
                     Process.Start(tFile)

@@ -179,7 +179,7 @@ Partial Public Class frmMain
         Try
 
             If Me.InvokeRequired Then
-                Me.Invoke(m_AddImageDelegate, New Object() {imageFilename, sTag, sDisplay, sURi})
+                Me.Invoke(m_AddImageDelegate, New Object() {imageFilename, sTag, sDisplay, sURi, bLoaded, sSTBID, nGroup})
             Else
 
                 Dim newThumb As ImageViewer
@@ -214,7 +214,7 @@ Partial Public Class frmMain
 
 
         Catch ex As Exception
-
+            MsgBox("Error adding thumbnail - " & ex.Message, MsgBoxStyle.Exclamation, "System Error")
         End Try
 
     End Sub
@@ -251,6 +251,7 @@ Partial Public Class frmMain
             If openFileDlg.ShowDialog() = DialogResult.OK Then
                 strCurrent_File = openFileDlg.FileName
             Else
+                openFileDlg.Dispose()
                 Return
             End If
         Else
@@ -819,7 +820,7 @@ Partial Public Class frmMain
 
                             Next
                         End If
-                        paths.Clear()
+                        If Not paths Is Nothing Then paths.Clear()
                         paths = Nothing
                     End If
 
@@ -1614,8 +1615,6 @@ Partial Public Class frmMain
                 Next
 
 
-                If listApprovedIds.Count > 0 Then
-
                     For Each thumbAppView In ThumbnailPanel1.Controls
 
 
@@ -1634,7 +1633,6 @@ Partial Public Class frmMain
                         End If
 
                     Next
-                End If
 
 
             Else

@@ -39,7 +39,7 @@ Public Class UploadTests
     End Sub
 
     <Fact>
-    Public Sub ApprovingSelectedDocumentsFollowsTheirApprovalStrings()
+    Public Sub SelectedDocumentsApproveWithTheirApprovalStringsAndRemoveWithTheirGroupIfAny()
         Dim strFile As String = Changes(True)
         RunUI(Sub()
                   Dim f As frmMain = OpenFile(strFile)
@@ -48,6 +48,10 @@ Public Class UploadTests
                   f.ApproveToolStripMenuItem1.PerformClick()
                   Assert.Equal({True, True, False, False}, Docs.Select(Function(d) d.bApproved))
                   Assert.True(f.UploadDocumentChangesToolStripMenuItem.Enabled)
+                  ' A selected document of no group is removed alone.
+                  Answer("Yes")
+                  f.RemoveDocumentToolStripMenuItem.PerformClick()
+                  Assert.Equal({False, True, False, False}, Docs.Select(Function(d) d.bRemove))
                   discard_changes()
               End Sub)
     End Sub
