@@ -46,7 +46,7 @@ Public Class frmComposite
 
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmComposite_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' pic1.Image must be set before LoadNewImage, which sizes the blank page from it.
         pic1.Image = m_OrigPic
@@ -236,7 +236,7 @@ Public Class frmComposite
         pic2.Width = pic1.Width
     End Sub
 
-    Private Sub Form1_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub frmComposite_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' The lasso rectangle is in screen coordinates of the old box size. After a resize it
         ' would map to a different part of the image, so it is cleared first.
         ClearSelection()

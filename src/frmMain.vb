@@ -714,14 +714,14 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuImage_Left.Click
+    Private Sub mnuImage_Left_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuImage_Left.Click
         RotateImageCounterclockwise(picMain)
         SetCurrentRotation(-90)
 
         picMain.Refresh()
     End Sub
 
-    Private Sub ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuImage_Right.Click
+    Private Sub mnuImage_Right_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuImage_Right.Click
         RotateImageClockwise(picMain)
         SetCurrentRotation(90)
 
@@ -729,14 +729,14 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub ToolStripMenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuImage_Flip.Click
+    Private Sub mnuImage_Flip_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuImage_Flip.Click
         FlipImage(picMain)
         SetCurrentRotation(180)
         picMain.Refresh()
 
     End Sub
 
-    Private Sub PrintToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuImage_Print.Click
+    Private Sub mnuImage_Print_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuImage_Print.Click
         nPagestoPrint = 0
         bPrintMulti = False
         nPagestoPrint = 1
@@ -978,7 +978,7 @@ Partial Public Class frmMain
         PrintSelectedToolStripMenuItem_Click(Nothing, Nothing)
     End Sub
 
-    Private Sub PartialDocumentToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuImage_Partial.Click
+    Private Sub mnuImage_Partial_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuImage_Partial.Click
         Dim frmDimage As New frmComposite
         frmDimage.setImage = picMain.Image
         frmDimage.ShowDialog(Me)
@@ -1144,10 +1144,10 @@ Partial Public Class frmMain
 
             strTemp = CreatePDFFromList(List1, App_Path() & "create.pdf", False, nIndex, bEncPDF, False)
             If Not listallFiles Is Nothing AndAlso listallFiles.Count > 0 Then
-                For Each xstrPDaF As String In listallFiles
+                For Each strPDFFile As String In listallFiles
                     Try
-                        If My.Computer.FileSystem.FileExists(xstrPDaF) Then
-                            My.Computer.FileSystem.DeleteFile(xstrPDaF)
+                        If My.Computer.FileSystem.FileExists(strPDFFile) Then
+                            My.Computer.FileSystem.DeleteFile(strPDFFile)
                         End If
                     Catch ex As Exception
 
@@ -1263,10 +1263,10 @@ Partial Public Class frmMain
             strTemp = CreatePDFFromList(List1, App_Path() & "user.pdf", False, nIndex, bEncPDF, True)
 
             If Not listallFiles Is Nothing AndAlso listallFiles.Count > 0 Then
-                For Each xstrPDaF As String In listallFiles
+                For Each strPDFFile As String In listallFiles
                     Try
-                        If My.Computer.FileSystem.FileExists(xstrPDaF) Then
-                            My.Computer.FileSystem.DeleteFile(xstrPDaF)
+                        If My.Computer.FileSystem.FileExists(strPDFFile) Then
+                            My.Computer.FileSystem.DeleteFile(strPDFFile)
                         End If
                     Catch ex As Exception
 
@@ -1383,10 +1383,10 @@ Partial Public Class frmMain
 
             'Delete the files listed in the List
             If Not listAllFiles Is Nothing AndAlso listAllFiles.Count > 0 Then
-                For Each xstrPDaF As String In listAllFiles
+                For Each strPDFFile As String In listAllFiles
                     Try
-                        If My.Computer.FileSystem.FileExists(xstrPDaF) Then
-                            My.Computer.FileSystem.DeleteFile(xstrPDaF)
+                        If My.Computer.FileSystem.FileExists(strPDFFile) Then
+                            My.Computer.FileSystem.DeleteFile(strPDFFile)
                         End If
                     Catch ex As Exception
 
@@ -1458,7 +1458,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub ToolStripMenuItem1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ApproveToolStripMenuItem1.Click
+    Private Sub ApproveToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ApproveToolStripMenuItem1.Click
         Dim nLoop As Integer
         Dim bChange As Boolean = False
         Dim thumbView As ImageViewer
@@ -1647,7 +1647,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub ToolStripMenuItem2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuImage_Remove.Click
+    Private Sub mnuImage_Remove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuImage_Remove.Click
         Dim thumbView As ImageViewer
         thumbView = CType(Me.ThumbnailPanel1.Controls(nCurrentImgIndex), ImageViewer)
         thumbView.Selected = True
