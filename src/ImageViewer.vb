@@ -145,7 +145,7 @@ Public Class ImageViewer
 
             Try
                 ' If reading the file directly throws, the file is read again through
-                ' modResources.image using its extension. An exception from that second attempt
+                ' modResources.get_image using its extension. An exception from that second attempt
                 ' propagates to the caller.
                 Call GetImage(imageFilename, imageFile)
             Catch ex As Exception
@@ -197,14 +197,7 @@ Public Class ImageViewer
 
 
         If Not imageFile Is Nothing Then
-            Dim img As Image
-            Try
-                img = imageFile
-            Catch ex As Exception
-
-
-                img = Nothing
-            End Try
+            Dim img As Image = imageFile
             If img Is Nothing Then
                 img = My.Resources.Digital
                 Me.m_loaded = False
@@ -284,15 +277,15 @@ Public Class ImageViewer
             g.DrawImage(Me.m_Image, left, top, imageWidth, imageHeight)
 
             If Me.m_IsActive = True Then
-                g.DrawRectangle(New Pen(Color.White, CType(1, Single)), left, top, imageWidth, imageHeight)
-                g.DrawRectangle(New Pen(Color.Blue, CType(2, Single)), left - 2, top - 2, imageWidth + 4, imageHeight + 4)
+                g.DrawRectangle(New Pen(Color.White, 1), left, top, imageWidth, imageHeight)
+                g.DrawRectangle(New Pen(Color.Blue, 2), left - 2, top - 2, imageWidth + 4, imageHeight + 4)
             End If
         End If
         ' The ticked frame is drawn whether or not the tile is a thumbnail. Its outer blue line is
         ' 1 px wide, while the active frame's is 2 px.
         If Me.CheckBox1.Checked = True Then
-            g.DrawRectangle(New Pen(Color.White, CType(1, Single)), left, top, imageWidth, imageHeight)
-            g.DrawRectangle(New Pen(Color.Blue, CType(1, Single)), left - 2, top - 2, imageWidth + 4, imageHeight + 4)
+            g.DrawRectangle(New Pen(Color.White, 1), left, top, imageWidth, imageHeight)
+            g.DrawRectangle(New Pen(Color.Blue, 1), left - 2, top - 2, imageWidth + 4, imageHeight + 4)
         End If
         If m_Progress.Visible = True Then
             m_Progress.Refresh()

@@ -4,7 +4,6 @@ Imports System.Drawing
 Public Class ThumbnailController
 
     Private m_CancelScanning As Boolean
-    Private ReadOnly cancelScanningLock As New Object
 
     Public Event OnStart As ThumbnailControllerEventHandler
     Public bOnStart As Boolean = False
@@ -69,9 +68,9 @@ Public Class ThumbnailController
             Try
 
                 ' A null, blank or "0" view URL means the record is not web-only.
-                If CType(_xdocs(i), Documents).sISViewURL Is Nothing OrElse CType(_xdocs(i), Documents).sISViewURL.Trim = "0" OrElse CType(_xdocs(i), Documents).sISViewURL.Trim = "" Then 'added 3/21/2012
+                If _xdocs(i).sISViewURL Is Nothing OrElse _xdocs(i).sISViewURL.Trim = "0" OrElse _xdocs(i).sISViewURL.Trim = "" Then 'added 3/21/2012
 
-                    If UCase(Mid(_xdocs(i).strFullPath, 1, 4)).ToUpper = "HTTP" Then
+                    If UCase(Mid(_xdocs(i).strFullPath, 1, 4)) = "HTTP" Then
                         If Not My.Computer.FileSystem.FileExists(strCache & "\" & (_xdocs(i).strFileName)) Then
                             File_Exists = bUseThreading OrElse isDataType(_xdocs(i), "dataonly")
                             If Not File_Exists Then

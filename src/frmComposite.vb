@@ -172,7 +172,7 @@ Public Class frmComposite
         'Get the ratio.  The ratio represents how much the
         'picture image was resized either horizonally or vertically
         'depending on which dimension had the largest difference.
-        Dim imgRatio As Single = CSng(imgWidth) / CSng(imgHeight)
+        Dim imgRatio As Single = imgWidth / imgHeight
         Dim picRatio As Single = CSng(picWidth) / CSng(picHeight)
 
         'Depending on which dimension is larger, we resize the
@@ -182,7 +182,7 @@ Public Class frmComposite
         'coordinates on the original image.
         If imgRatio >= picRatio Then
             'Orginal image is wider, compare widths
-            ratio = CSng(picWidth) / CSng(imgWidth)
+            ratio = picWidth / imgWidth
             scaledWidth = imgWidth * ratio
             scaledHeight = imgHeight * ratio
 
@@ -196,7 +196,7 @@ Public Class frmComposite
             pictureLocation.Y = CInt((lassoPoint.Y - yOffset) / ratio)
         Else
             'Original image is taller, compare heights
-            ratio = CSng(picHeight) / CSng(imgHeight)
+            ratio = picHeight / imgHeight
             scaledWidth = imgWidth * ratio
             scaledHeight = imgHeight * ratio
 
@@ -259,16 +259,13 @@ Public Class frmComposite
     Private Sub EmailDocumentToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EmailDocumentToolStripMenuItem.Click
 
         Dim mEmail As New MAPI
-        Dim pImgs() As Byte = Nothing
-        pImgs = Nothing
-        pImgs = SaveImageToG4Tiff(pic2.Image)
+        Dim pImgs() As Byte = SaveImageToG4Tiff(pic2.Image)
         ' The fixed file name means each email overwrites the previous temp file. It is deleted
         ' after the mail popup call returns.
         My.Computer.FileSystem.WriteAllBytes(App_Path() & "\temp.tif", pImgs, False)
         mEmail.AddAttachment(App_Path() & "\temp.tif")
         mEmail.SendMailPopup("User Access Viewer - Email", "")
         mEmail = Nothing
-        pImgs = Nothing
         pImgs = Nothing
         If My.Computer.FileSystem.FileExists(App_Path() & "\temp.tif") Then
             My.Computer.FileSystem.DeleteFile(App_Path() & "\temp.tif")
@@ -304,7 +301,6 @@ Public Class frmComposite
                 ' after so only this page is converted and its previous contents are lost.
                 frmMain.List1.Items.Clear()
                 frmMain.List1.Items.Add(App_Path() & "temp.tif")
-                tImages = Nothing
                 tImages = Nothing
                 CreatePDFFromList(frmMain.List1, tFile, False, 0, False, True)
                 My.Computer.FileSystem.DeleteFile(App_Path() & "temp.tif")
@@ -343,7 +339,6 @@ Public Class frmComposite
         ' is always a single page.
         e.Graphics.DrawImage(pic2.Image, e.MarginBounds.Left, e.MarginBounds.Top, e.MarginBounds.Width, e.MarginBounds.Height)
         e.HasMorePages = False
-        Exit Sub
     End Sub
 
 End Class

@@ -199,10 +199,8 @@ Partial Public Class frmMain
 
                 newThumb.IsLoaded = bLoaded
 
-                nsize = 0
-
                 newThumb.IsThumbnail = True
-                newThumb.Tag = sTag.ToString()
+                newThumb.Tag = sTag
                 newThumb.Name = imageFilename
                 newThumb.Label1.Text = sDisplay
 
@@ -1104,7 +1102,7 @@ Partial Public Class frmMain
 
                     If Docs(ViewOne.Tag.ToString.Substring(5)).sprintURL Is Nothing OrElse Docs(ViewOne.Tag.ToString.Substring(5)).sprintURL.Length = 0 Then
 
-                        If UCase(Mid(Docs(nCurrentImgIndex).strFullPath, 1, 4)).ToUpper() = "HTTP" Then
+                        If UCase(Mid(Docs(nCurrentImgIndex).strFullPath, 1, 4)) = "HTTP" Then
 
                             ' Doesnt exist download it from file service
                             If Not My.Computer.FileSystem.FileExists(strCache & "\" & Docs(nCurrentImgIndex).strFileName) Then
@@ -1221,7 +1219,7 @@ Partial Public Class frmMain
 
                     If Docs(ViewOne.Tag.ToString.Substring(5)).sprintURL Is Nothing OrElse Docs(ViewOne.Tag.ToString.Substring(5)).sprintURL.Length = 0 Then
 
-                        If UCase(Mid(Docs(nCurrentImgIndex).strFullPath, 1, 4)).ToUpper() = "HTTP" Then
+                        If UCase(Mid(Docs(nCurrentImgIndex).strFullPath, 1, 4)) = "HTTP" Then
 
                             ' Doesnt exist download it from file service
                             If Not My.Computer.FileSystem.FileExists(strCache & "\" & Docs(nCurrentImgIndex).strFileName) Then
@@ -1339,7 +1337,7 @@ Partial Public Class frmMain
 
                     If Docs(ViewOne.Tag.ToString.Substring(5)).sprintURL Is Nothing OrElse Docs(ViewOne.Tag.ToString.Substring(5)).sprintURL.Length = 0 Then
 
-                        If UCase(Mid(Docs(nCurrentImgIndex).strFullPath, 1, 4)).ToUpper() = "HTTP" Then
+                        If UCase(Mid(Docs(nCurrentImgIndex).strFullPath, 1, 4)) = "HTTP" Then
 
                             ' Doesnt exist download it from file service
                             If Not My.Computer.FileSystem.FileExists(strCache & "\" & Docs(nCurrentImgIndex).strFileName) Then
